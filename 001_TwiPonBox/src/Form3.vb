@@ -45,7 +45,7 @@ Public Class Form3
     Public Sub Disp_GridView()
         Try
             ' ﾌｫﾝﾄ設定
-            Const STR_key_ImageColumn As String = "Image"
+            Const STR_key_ImageColumn As String = "image"
             DT_Config = ReadXML_AppConf()
             ' RGB takes the three components as 0-255 values, and FromOle turns the packed result
             ' into a Color.
@@ -69,7 +69,7 @@ Public Class Form3
             DT.Clear()
             ' Binding an empty table first drops the columns generated from the previous table.
             Me.DataGridView1.DataSource = DT
-            ' Remove throws when no column has this name. InitProc adds "Image" so the first
+            ' Remove throws when no column has this name. InitProc adds "image" so the first
             ' redraw has one to remove.
             Me.DataGridView1.Columns.Remove(STR_key_ImageColumn)
             Threading.Thread.Sleep(200)
@@ -95,7 +95,7 @@ Public Class Form3
                 Dim UserId As String = row.Cells(GridColumns.user_id.ToString).Value
                 ' Profile images are stored under the user id with no extension, one file per
                 ' user. A missing file throws and stops the redraw.
-                Dim oImage As Image = Image.FromFile(STR_SAVE_PATH_IMG & "\" & UserId)
+                Dim oImage As Image = Image.FromFile(IO.Path.Combine(STR_SAVE_PATH_IMG, UserId))
                 ' This scales to 48x48 so the picture fits the 60-pixel image column.
                 Dim someBm As New Bitmap(oImage, 48, 48)
                 row.Cells(GridColumns.image.ToString).Value = someBm
@@ -236,7 +236,7 @@ Public Class Form3
 
             '画像列追加
             Dim IconColumn As New DataGridViewImageColumn
-            IconColumn.Name = "Image"
+            IconColumn.Name = "image"
             IconColumn.ValuesAreIcons = False
             Me.DataGridView1.Columns.Add(IconColumn)
 

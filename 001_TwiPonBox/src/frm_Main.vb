@@ -20,7 +20,7 @@ Public Class frm_Main
             ' the start window.
             If System.IO.File.Exists(AppConst.STR_FNM_Conf) = False Then
                 Dim DT_Conf As New Type.TwiPonAppClass
-                XmlUtil.WriteXML_AppConf(AppConst.STR_FNM_Conf, DT_Conf)
+                Form3.WriteXML_AppConf(DT_Conf)
 
                 frm_Set.Show()
 
@@ -38,7 +38,7 @@ Public Class frm_Main
         Try
 
             ' Settings are reread from the file on every call.
-            DT_Config = XmlUtil.ReadXML_AppConf()
+            DT_Config = Form3.ReadXML_AppConf()
 
             Dim NW_Cred As New System.Net.NetworkCredential(DT_Config.user_name, _
                                             DT_Config.user_pass)

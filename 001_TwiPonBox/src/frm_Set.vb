@@ -174,6 +174,7 @@ Public Class frm_Set
 
             'フォント
             Me.lbl_font_dmy.Font = New System.Drawing.Font(dt_cf.font_family, CInt(dt_cf.font_Size))
+            Me.txt_font_size.Text = dt_cf.font_Size
 
             '背景色，文字色の色変換
             If dt_cf.font_BackColor_R <> String.Empty And dt_cf.font_BackColor_G <> String.Empty _
