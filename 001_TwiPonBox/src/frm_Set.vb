@@ -123,7 +123,7 @@ Public Class frm_Set
                 sFn_chk = System.IO.Path.GetExtension(sFn)      '拡張部のみ取得
                 If sFn_chk = ".wav" Then
                     sFn_x = sFn             '保存
-                    sFn = sFn.Replace(".\", "")
+                    sFn = System.IO.Path.GetFileName(sFn)
                     ComboBox1.Items.Add(sFn)
                 End If
             Next

@@ -18,6 +18,8 @@ Public Class ComUtil
     '機能	:wavファイルを鳴らす
     Public Shared Sub PlaySound(ByVal fnm As String)
         Dim player As New System.Media.SoundPlayer(fnm)
+        ' 読み込みは同期で行い、ファイルがなければここで例外になる
+        player.Load()
         player.Play()
     End Sub
 
