@@ -96,6 +96,7 @@ Public Class TimelineTests
                         Ends("二重起動されました、終了します。")
                     Finally
                         p.Kill()
+                        p.WaitForExit()
                     End Try
                 End Using
             End Sub)
