@@ -14,6 +14,10 @@ Friend Module Ui
     Private ReadOnly Unhandled As New List(Of Exception)
     Private ReadOnly Saved As New Dictionary(Of String, String)
 
+    Sub New()
+        AddHandler Application.ThreadException, Sub(s, e) Unhandled.Add(e.Exception)
+    End Sub
+
     Public ReadOnly Property Forms As TwiPonBox.My.MyProject.MyForms
         Get
             Return TwiPonBox.My.MyProject.Forms
@@ -29,7 +33,6 @@ Friend Module Ui
         Dim err As Exception = Nothing
         Dim t As New Threading.Thread(
             Sub()
-                AddHandler Application.ThreadException, Sub(s, e) Unhandled.Add(e.Exception)
                 Dim answer As New Timer With {.Interval = 50}
                 AddHandler answer.Tick, AddressOf AnswerBoxes
                 answer.Start()

@@ -39,7 +39,6 @@ Partial Class frm_tweet
         'txt_tweet
         '
         Me.txt_tweet.Location = New System.Drawing.Point(12, 28)
-        Me.txt_tweet.MaxLength = 140
         Me.txt_tweet.Multiline = True
         Me.txt_tweet.Name = "txt_tweet"
         Me.txt_tweet.Size = New System.Drawing.Size(368, 60)
