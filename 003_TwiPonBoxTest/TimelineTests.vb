@@ -74,10 +74,12 @@ Public Class TimelineTests
     <Fact>
     Public Sub OutOfRangeSettingsOrASecondCopyShowAMessageAndEnd()
         Dim Ends = Sub(message As String)
-                       Forms.Form3.WriteXML_AppConf(New TwiPonAppClass)
+                       Dim f3 = Forms.Form3
+                       f3.WriteXML_AppConf(New TwiPonAppClass)
                        ShowMain()
                        Assert.True(Ended())
                        Assert.Equal({message}, Boxes)
+                       Assert.False(f3.NotifyIcon1.Visible)
                    End Sub
         Run(Sub()
                 Setting("NUM_DATA_MAX_REC", "19")
@@ -119,8 +121,10 @@ Public Class TimelineTests
                 Assert.False(f3.NotifyIcon1.Visible)
             End Sub)
         Run(Sub()
-                Start().EndStripMenuItem1.PerformClick()
+                Dim f3 = Start()
+                f3.EndStripMenuItem1.PerformClick()
                 Assert.True(Ended())
+                Assert.False(f3.NotifyIcon1.Visible)
             End Sub)
     End Sub
 

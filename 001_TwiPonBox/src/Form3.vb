@@ -588,11 +588,13 @@ Public Class Form3
             If UBound(Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)) > 0 Then
 
                 MessageBox.Show("二重起動されました、終了します。", PAGE_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                NotifyIcon1.Visible = False
                 Application.Exit() : Exit Sub
 
             End If
 
             If Check_Load() = False Then
+                NotifyIcon1.Visible = False
                 Application.Exit()
                 Exit Sub
             End If
@@ -762,6 +764,7 @@ Public Class Form3
 
 
     Private Sub EndStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndStripMenuItem1.Click
+        NotifyIcon1.Visible = False
         Application.Exit()
     End Sub
 End Class
