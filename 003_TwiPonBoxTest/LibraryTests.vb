@@ -53,7 +53,7 @@ Public Class LibraryTests
         Assert.Equal("localhost", ConFunc.GetConfig_FW("mail_host"))
         Assert.Null(ConFunc.GetConfig_FW("no_such_key"))
 
-        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
+        Dim dir = NewFolder()
         Dim fp = Path.Combine(dir, "fw_{0:yyyyMMdd}.txt")
         ConFunc.WriteLog_FW(fp, "一行目")
         ConFunc.WriteLog_FW(fp, "二行目")
@@ -90,7 +90,7 @@ Public Class LibraryTests
         Assert.Equal("DeskClient", ComUtil.Get_SourceStr("<a href=""http://localhost/"" rel=""nofollow"">DeskClient</a>"))
         Assert.Equal("web", ComUtil.Get_SourceStr("web"))
 
-        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
+        Dim dir = NewFolder()
         File.WriteAllText(Path.Combine(dir, "11"), "")
         File.WriteAllText(Path.Combine(dir, "12"), "")
         ComUtil.DleteFile_forDir(dir)

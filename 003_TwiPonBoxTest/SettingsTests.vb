@@ -1,14 +1,12 @@
-Imports System.Xml.Serialization
 Imports TwiPonBox
 Imports TwiPonBoxFW.Type
 
 <Collection("program")>
 Public Class SettingsTests
 
+    ' The settings file as the program reads it.
     Private Shared Function Saved() As TwiPonAppClass
-        Using s As New FileStream(AppConst.STR_FNM_Conf, FileMode.Open)
-            Return CType(New XmlSerializer(GetType(TwiPonAppClass)).Deserialize(s), TwiPonAppClass)
-        End Using
+        Return Forms.Form3.ReadXML_AppConf()
     End Function
 
     <Fact>

@@ -27,7 +27,7 @@ Friend Module Ui
     ''' <summary>Runs body on a new thread in a new working folder, then ends the program.</summary>
     Public Sub Run(body As Action)
         Dim home As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "twiponbox-" & Guid.NewGuid.ToString("N"))).FullName
+        Environment.CurrentDirectory = NewFolder()
         Boxes.Clear()
         Unhandled.Clear()
         Dim err As Exception = Nothing
@@ -56,6 +56,11 @@ Friend Module Ui
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
         If Unhandled.Count > 0 Then Throw New Exception("unhandled", Unhandled(0))
     End Sub
+
+    ''' <summary>Makes a new empty folder under the temp folder.</summary>
+    Public Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "twiponbox-" & Guid.NewGuid.ToString("N"))).FullName
+    End Function
 
     ' Closes each open message box, keeping its text.
     Private Sub AnswerBoxes(sender As Object, e As EventArgs)
