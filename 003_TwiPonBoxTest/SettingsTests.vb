@@ -46,6 +46,16 @@ Public Class SettingsTests
                 Assert.Equal({9, 255, 0}, {CInt(fs.lbl_font_dmy.Font.Size), CInt(fs.pnl_Color.BackColor.G), CInt(fs.pnl_ForeColor.BackColor.G)})
                 Assert.Equal("90", fs.txt_font_rHeight.Text)
 
+                ' A row height or font size that is not a number is refused with a message.
+                fs.txt_font_rHeight.Text = ""
+                Assert.False(fs.ValidateChildren(ValidationConstraints.None))
+                fs.txt_font_rHeight.Text = "90"
+                fs.txt_font_size.Text = "x"
+                Assert.False(fs.ValidateChildren(ValidationConstraints.None))
+                Assert.Equal({"数値以外が入力されています。", "数値以外が入力されています。"}, Boxes)
+                fs.txt_font_size.Text = "12"
+                Boxes.Clear()
+
                 ' Wave sound with no file picked: a message, and nothing written.
                 fs.txt_user.Text = "bob"
                 fs.ComboBox1.SelectedIndex = -1

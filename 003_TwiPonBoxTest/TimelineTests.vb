@@ -37,6 +37,12 @@ Public Class TimelineTests
                 Assert.Equal("TwiPonBox :tester", f3.Text)
                 Assert.Empty(Boxes)
             End Sub)
+        ' A settings file with a colour part or the font size left empty shows the timeline too.
+        Run(Sub()
+                Dim f3 = Start(New TwiPonAppClass With {.user_name = "tester", .font_BackColor_G = "", .font_ForeColor_B = "", .font_Size = ""})
+                Assert.Equal(Served().Length, f3.DataGridView1.Rows.Count)
+                Assert.Empty(Boxes)
+            End Sub)
     End Sub
 
     <Fact>
@@ -53,19 +59,32 @@ Public Class TimelineTests
                 Assert.Matches("^Last Update: \d\d/\d\d \d\d:\d\d$", status.Text)
 
                 ' Two new posts: both are added and counted, the wave plays, the balloon shows
-                ' the last row added.
+                ' the last row added. The poster's picture, saved within NUM_lIMIT_HH_IMAGE hours,
+                ' is not fetched again, and the redraw releases the pictures that it replaces.
                 HttpUtil.OAuth_UpdateTweet("tick one")
                 HttpUtil.OAuth_UpdateTweet("tick two")
+                Dim pic = Path.Combine("img", CStr(Served()(0)("user")("id")))
+                Using b As New Bitmap(2, 2)
+                    b.Save(pic)
+                End Using
+                Dim mine = File.ReadAllBytes(pic)
+                Dim shown = CType(f3.DataGridView1.Rows(0).Cells("image").Value, Bitmap)
                 Tick(f3, Function() status.Text <> "")
+                Assert.Equal(mine, File.ReadAllBytes(pic))
+                Assert.Throws(Of ArgumentException)(Function() shown.Width)
                 Assert.Equal(rows + 2, f3.DT_Twit.Rows.Count)
                 Assert.Matches("^Last Update: \d\d/\d\d \d\d:\d\d /新着：2件$", status.Text)
                 Assert.Equal(Served()(0)("user")("screen_name") & vbCrLf & "tick one", f3.NotifyIcon1.BalloonTipText)
                 Assert.False(File.Exists(LogFile("ErrorLog")))
 
-                ' The chosen wave is gone: playing it fails, and the tick logs the error.
+                ' The chosen wave is gone: playing it fails, and the tick logs the error. The
+                ' poster's picture, now older than the limit (Mono takes the oldest time stamp for
+                ' the creation time), is fetched again.
                 File.Delete("a.wav")
+                File.SetLastWriteTime(pic, Now.AddHours(-AppConst.NUM_lIMIT_HH_IMAGE - 1))
                 HttpUtil.OAuth_UpdateTweet("tick three")
                 Tick(f3, Function() File.Exists(LogFile("ErrorLog")))
+                Assert.NotEqual(mine, File.ReadAllBytes(pic))
                 Assert.Contains("at TwiPonBoxFW.ComUtil.PlaySound", File.ReadAllText(LogFile("ErrorLog")))
                 Assert.Empty(Boxes)
             End Sub)

@@ -49,24 +49,28 @@ Public Class Form3
             DT_Config = ReadXML_AppConf()
             ' RGB takes the three components as 0-255 values, and FromOle turns the packed result
             ' into a Color.
-            If DT_Config.font_BackColor_R <> String.Empty Or DT_Config.font_BackColor_G = String.Empty Or DT_Config.font_BackColor_B = String.Empty Then
+            If DT_Config.font_BackColor_R <> String.Empty And DT_Config.font_BackColor_G <> String.Empty And DT_Config.font_BackColor_B <> String.Empty Then
                 Dim bc As Color = System.Drawing.ColorTranslator.FromOle(RGB(DT_Config.font_BackColor_R, DT_Config.font_BackColor_G, DT_Config.font_BackColor_B))
                 Me.BackColor = bc
                 Me.DataGridView1.DefaultCellStyle.BackColor = bc
             End If
-            If DT_Config.font_ForeColor_R <> String.Empty Or DT_Config.font_ForeColor_G = String.Empty Or DT_Config.font_ForeColor_B = String.Empty Then
+            If DT_Config.font_ForeColor_R <> String.Empty And DT_Config.font_ForeColor_G <> String.Empty And DT_Config.font_ForeColor_B <> String.Empty Then
                 Dim fc As Color = System.Drawing.ColorTranslator.FromOle(RGB(DT_Config.font_ForeColor_R, DT_Config.font_ForeColor_G, DT_Config.font_ForeColor_B))
                 Me.DataGridView1.DefaultCellStyle.ForeColor = fc
             End If
             If Not (DT_Config.font_Size = String.Empty Or DT_Config.font_Size = "" Or DT_Config.font_family = "") Then
-                ' CInt throws on a non-numeric size, which ends the whole redraw.
+                ' CSng throws on a non-numeric size, which ends the whole redraw.
                 Me.DataGridView1.DefaultCellStyle.Font = _
-                New Font(DT_Config.font_family, CInt(DT_Config.font_Size))
+                New Font(DT_Config.font_family, CSng(DT_Config.font_Size))
             End If
 
             ' DataGrid設定
             Dim DT As New DataTable
             DT.Clear()
+            ' The previous redraw's pictures are released before their rows go.
+            For Each row As DataGridViewRow In Me.DataGridView1.Rows()
+                If TypeOf row.Cells(STR_key_ImageColumn).Value Is Image Then row.Cells(STR_key_ImageColumn).Value.Dispose()
+            Next
             ' Binding an empty table first drops the columns generated from the previous table.
             Me.DataGridView1.DataSource = DT
             ' Remove throws when no column has this name. InitProc adds "image" so the first
@@ -98,6 +102,8 @@ Public Class Form3
                 Dim oImage As Image = Image.FromFile(IO.Path.Combine(STR_SAVE_PATH_IMG, UserId))
                 ' This scales to 48x48 so the picture fits the 60-pixel image column.
                 Dim someBm As New Bitmap(oImage, 48, 48)
+                ' Releasing the file's image lets DownloadImage replace the file later.
+                oImage.Dispose()
                 row.Cells(GridColumns.image.ToString).Value = someBm
             Next
 
@@ -157,10 +163,10 @@ Public Class Form3
             Dim fileName As String = AppConst.STR_FNM_Conf
             Dim xs As New System.Xml.Serialization.XmlSerializer(GetType(TwiPonBoxFW.Type.TwiPonAppClass))
             ' FileMode.Open throws when the settings file does not exist.
-            Dim fs As New System.IO.FileStream(fileName, IO.FileMode.Open)
-            Dim obj As TwiPonBoxFW.Type.TwiPonAppClass = DirectCast(xs.Deserialize(fs), TwiPonBoxFW.Type.TwiPonAppClass)
-            fs.Close()
-            Return obj
+            Using fs As New System.IO.FileStream(fileName, IO.FileMode.Open)
+                Dim obj As TwiPonBoxFW.Type.TwiPonAppClass = DirectCast(xs.Deserialize(fs), TwiPonBoxFW.Type.TwiPonAppClass)
+                Return obj
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -332,8 +338,9 @@ Public Class Form3
                 ' Resulting text: "name: tweet", a line break, "●display name, 07/16 12:30, from
                 ' client", and a line break.
                 NewRow(GridColumns.text.ToString) += vbCrLf & "●" & uname & ", " & created_at & ", " & strSource & vbCrLf
-                ' At or below the minimum font size, an extra blank line is appended to each row.
-                If CInt(DT_Config.font_Size) <= AppConst.NUM_Min_font_Size Then
+                ' At or below the minimum font size, an extra blank line is appended to each row. An
+                ' empty size, which Disp_GridView leaves at the grid's default, adds none.
+                If DT_Config.font_Size <> String.Empty AndAlso CSng(DT_Config.font_Size) <= AppConst.NUM_Min_font_Size Then
                     NewRow(GridColumns.text.ToString) += vbCrLf
                 End If
                 ' text_02 keeps the bare post text, which Retween_Proc quotes.
@@ -470,12 +477,12 @@ Public Class Form3
 
             ' The image file name is the user id. A newer image for the same user replaces the
             ' same file.
-            SavePath = STR_expTxt & "\" & uid
+            SavePath = IO.Path.Combine(STR_expTxt, uid)
             DateCre = System.IO.File.GetCreationTime(SavePath)
 
             If System.IO.File.Exists(SavePath) Then
                 '作成日が指定日数以上前か調べる
-                If DateNow >= DateCre Then
+                If DateNow < DateCre Then
                     Exit Try
                 Else
                     ' 元ファイル削除
@@ -490,35 +497,36 @@ Public Class Form3
                 )
 
 
-            Dim response As System.Net.HttpWebResponse = _
+            Using response As System.Net.HttpWebResponse = _
                 CType( _
                     request.GetResponse(), _
                     System.Net.HttpWebResponse _
                 )
 
 
-            Dim stream As System.IO.Stream = response.GetResponseStream()
+                Using stream As System.IO.Stream = response.GetResponseStream()
 
-            Dim fs As New System.IO.FileStream( _
-                SavePath, _
-                System.IO.FileMode.Create, _
-                System.IO.FileAccess.Write _
-            )
+                    Using fs As New System.IO.FileStream( _
+                        SavePath, _
+                        System.IO.FileMode.Create, _
+                        System.IO.FileAccess.Write _
+                    )
 
-            Dim b As Integer
-            While True
-                b = stream.ReadByte()
-                ' ReadByte returns -1 only at the end of the stream. Any other value is 0-255, so
-                ' ToByte cannot overflow.
-                If b = -1 Then
-                    Exit While
-                End If
+                        Dim b As Integer
+                        While True
+                            b = stream.ReadByte()
+                            ' ReadByte returns -1 only at the end of the stream. Any other value
+                            ' is 0-255, so ToByte cannot overflow.
+                            If b = -1 Then
+                                Exit While
+                            End If
 
-                fs.WriteByte(System.Convert.ToByte(b))
-            End While
+                            fs.WriteByte(System.Convert.ToByte(b))
+                        End While
 
-            fs.Close()
-            stream.Close()
+                    End Using
+                End Using
+            End Using
         Catch ex As Exception
             WriteLog02(AppUtilities.GetConfig("ErrorLog"), "[ERROR] " & ex.ToString)
             Throw ex

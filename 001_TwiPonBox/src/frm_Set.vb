@@ -121,7 +121,7 @@ Public Class frm_Set
             '拡張子(.wav)のみコンボボックスのアイテムに登録
             For Each sFn In s_fnm       'ファイル一覧を検索
                 sFn_chk = System.IO.Path.GetExtension(sFn)      '拡張部のみ取得
-                If sFn_chk = ".wav" Then
+                If LCase(sFn_chk) = ".wav" Then
                     sFn_x = sFn             '保存
                     sFn = System.IO.Path.GetFileName(sFn)
                     ComboBox1.Items.Add(sFn)
@@ -173,7 +173,7 @@ Public Class frm_Set
             Me.txt_font_rHeight.Text = dt_cf.font_rHeight
 
             'フォント
-            Me.lbl_font_dmy.Font = New System.Drawing.Font(dt_cf.font_family, CInt(dt_cf.font_Size))
+            If dt_cf.font_Size <> String.Empty Then Me.lbl_font_dmy.Font = New System.Drawing.Font(dt_cf.font_family, CSng(dt_cf.font_Size))
             Me.txt_font_size.Text = dt_cf.font_Size
 
             '背景色，文字色の色変換
@@ -252,9 +252,7 @@ Public Class frm_Set
         If Not IsNumeric(Me.txt_font_rHeight.Text) Then
             e.Cancel = True
             MessageBox.Show("数値以外が入力されています。")
-        End If
-        '「行高さ」の値チェック（数値範囲）
-        If CInt(Me.txt_font_rHeight.Text) < 50 Or CInt(Me.txt_font_rHeight.Text) > 200 Then
+        ElseIf CInt(Me.txt_font_rHeight.Text) < 50 Or CInt(Me.txt_font_rHeight.Text) > 200 Then    '「行高さ」の値チェック（数値範囲）
             e.Cancel = True
             MessageBox.Show("高さは、50以上、200以内の範囲を指定下さい。")
         End If
@@ -266,9 +264,7 @@ Public Class frm_Set
         If Not IsNumeric(Me.txt_font_size.Text) Then
             e.Cancel = True
             MessageBox.Show("数値以外が入力されています。")
-        End If
-        'フォントのサイズチェック（数値範囲）
-        If CInt(Me.txt_font_size.Text) < 6 Or CInt(Me.txt_font_size.Text) > 30 Then
+        ElseIf CInt(Me.txt_font_size.Text) < 6 Or CInt(Me.txt_font_size.Text) > 30 Then    'フォントのサイズチェック（数値範囲）
             e.Cancel = True
             MessageBox.Show("高さは、6以上、30以内の範囲を指定下さい。")
         End If
