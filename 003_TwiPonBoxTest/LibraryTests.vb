@@ -86,14 +86,14 @@ Public Class LibraryTests
 
     <Fact>
     Public Sub ComUtilReadsTheApiFieldsAndClearsTheImageFolder()
-        Assert.Equal(New DateTime(2008, 8, 27, 13, 8, 45, DateTimeKind.Utc).ToLocalTime(), ComUtil.ConvGMT_ToDtaetime("Wed Aug 27 13:08:45 +0000 2008"))
+        Assert.Equal(New DateTime(2008, 8, 27, 13, 8, 45, DateTimeKind.Utc).ToLocalTime(), ComUtil.ConvGMT_ToDatetime("Wed Aug 27 13:08:45 +0000 2008"))
         Assert.Equal("DeskClient", ComUtil.Get_SourceStr("<a href=""http://localhost/"" rel=""nofollow"">DeskClient</a>"))
         Assert.Equal("web", ComUtil.Get_SourceStr("web"))
 
         Dim dir = NewFolder()
         File.WriteAllText(Path.Combine(dir, "11"), "")
         File.WriteAllText(Path.Combine(dir, "12"), "")
-        ComUtil.DleteFile_forDir(dir)
+        ComUtil.DeleteFile_forDir(dir)
         Assert.Empty(Directory.GetFiles(dir))
     End Sub
 End Class

@@ -59,7 +59,7 @@ Public Class TimelineTests
                 Assert.Matches("^Last Update: \d\d/\d\d \d\d:\d\d$", status.Text)
 
                 ' Two new posts: both are added and counted, the wave plays, the balloon shows
-                ' the last row added. The poster's picture, saved within NUM_lIMIT_HH_IMAGE hours,
+                ' the last row added. The poster's picture, saved within NUM_LIMIT_HH_IMAGE hours,
                 ' is not fetched again, and the redraw releases the pictures that it replaces.
                 HttpUtil.OAuth_UpdateTweet("tick one")
                 HttpUtil.OAuth_UpdateTweet("tick two")
@@ -81,7 +81,7 @@ Public Class TimelineTests
                 ' poster's picture, now older than the limit (Mono takes the oldest time stamp for
                 ' the creation time), is fetched again.
                 File.Delete("a.wav")
-                File.SetLastWriteTime(pic, Now.AddHours(-AppConst.NUM_lIMIT_HH_IMAGE - 1))
+                File.SetLastWriteTime(pic, Now.AddHours(-AppConst.NUM_LIMIT_HH_IMAGE - 1))
                 HttpUtil.OAuth_UpdateTweet("tick three")
                 Tick(f3, Function() File.Exists(LogFile("ErrorLog")))
                 Assert.NotEqual(mine, File.ReadAllBytes(pic))

@@ -5,7 +5,7 @@ Imports System.Configuration
 Imports System.IO
 
 Friend Module AppUtilities
-    Dim dummy As String = ""
+    Dim logLock As String = ""
 
     ' ブランク判定
     Public Function IsBlank(ByVal str As String) As Boolean
@@ -27,7 +27,7 @@ Friend Module AppUtilities
         If flg = "0" Or flg = String.Empty Then Exit Sub
 
         ' Serializes writers so lines from different threads do not interleave.
-        SyncLock dummy
+        SyncLock logLock
             Try
                 ' The path is a format string; for example, "log_{0:yyyyMMdd}.txt" gives one file
                 ' per day.

@@ -172,7 +172,7 @@ Public Class Form3
         End Try
     End Function
 
-    Public Sub Set_Meaage_FormStart(ByVal str As String)
+    Public Sub Set_Message_FormStart(ByVal str As String)
         frm_Start.lbl_msg.Text = str
     End Sub
 
@@ -210,7 +210,7 @@ Public Class Form3
         Try
             DT_Config = ReadXML_AppConf()
 
-            Call Set_Meaage_FormStart(AppUtilities.GetConfig("MSG_S001"))
+            Call Set_Message_FormStart(AppUtilities.GetConfig("MSG_S001"))
 
             ' A Windows Forms timer ticks on the UI thread, so no tick can run before InitProc
             ' returns.
@@ -272,7 +272,7 @@ Public Class Form3
             ' for counting only new posts.
             DT_Twit.PrimaryKey = New DataColumn() {DT_Twit.Columns(GridColumns.id.ToString)}
 
-            Call ComUtil.DleteFile_forDir(STR_SAVE_PATH_IMG)
+            Call ComUtil.DeleteFile_forDir(STR_SAVE_PATH_IMG)
 
 
             ' This first fetch runs while frm_Main.NUM_Stat is not yet 1. ReadTweet therefore
@@ -316,7 +316,7 @@ Public Class Form3
                 Dim tweet As String = row("text")
                 Dim created_at As String = row("created_at")
                 Try
-                    Dim c As DateTime = ComUtil.ConvGMT_ToDtaetime(created_at)
+                    Dim c As DateTime = ComUtil.ConvGMT_ToDatetime(created_at)
                     ' If the conversion fails, the raw created_at string from the response is
                     ' kept.
                     created_at = c.ToString("MM/dd HH:mm")
@@ -343,7 +343,7 @@ Public Class Form3
                 If DT_Config.font_Size <> String.Empty AndAlso CSng(DT_Config.font_Size) <= AppConst.NUM_Min_font_Size Then
                     NewRow(GridColumns.text.ToString) += vbCrLf
                 End If
-                ' text_02 keeps the bare post text, which Retween_Proc quotes.
+                ' text_02 keeps the bare post text, which Retweet_Proc quotes.
                 NewRow(GridColumns.text_02.ToString) = tweet
                 NewRow(GridColumns.user_id.ToString) = uid
                 NewRow(GridColumns.user_screen_name.ToString) = ScreenName
@@ -397,7 +397,7 @@ Public Class Form3
 
                 Try
                     ' A failure for one row skips that row only. The loop goes on with the rest.
-                    retDt = AddDt_byRow(retDt, NewRow)  ' ByRow To DataTavle
+                    retDt = AddDt_byRow(retDt, NewRow)  ' ByRow To DataTable
                 Catch ex As Exception
 
                     Exit Try
@@ -473,7 +473,7 @@ Public Class Form3
             Dim DateCre As DateTime
             Dim DateNow As DateTime
             DateNow = Now()
-            DateNow = DateNow.AddHours(-AppConst.NUM_lIMIT_HH_IMAGE)
+            DateNow = DateNow.AddHours(-AppConst.NUM_LIMIT_HH_IMAGE)
 
             ' The image file name is the user id. A newer image for the same user replaces the
             ' same file.
@@ -547,8 +547,8 @@ Public Class Form3
             frm_tweet.Show()
         End If
     End Sub
-    Public Sub Retween_Proc()
-        'Retween
+    Public Sub Retweet_Proc()
+        'Retweet
         If DataGridView1.CurrentCell.RowIndex >= 0 Then
             Me.Enabled = False
             Timer1.Enabled = False
@@ -584,7 +584,7 @@ Public Class Form3
             ' from the three actions is ignored.
             If e.KeyCode = Keys.F4 Then Tweet_Proc()
             If e.KeyCode = Keys.F5 Then Reply_Proc()
-            If e.KeyCode = Keys.F6 Then Retween_Proc()
+            If e.KeyCode = Keys.F6 Then Retweet_Proc()
         Catch ex As Exception
         End Try
     End Sub
@@ -716,7 +716,7 @@ Public Class Form3
 
     Private Sub RTToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RTToolStripMenuItem.Click
         Try
-            Call Retween_Proc()
+            Call Retweet_Proc()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -732,7 +732,7 @@ Public Class Form3
 
     Private Sub btn_RT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_RT.Click
         Try
-            Call Retween_Proc()
+            Call Retweet_Proc()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try

@@ -6,9 +6,9 @@ Imports System.Text.RegularExpressions
 
 Public Class ComUtil
 
-    '関数名	:DleteFile_forDir
+    '関数名	:DeleteFile_forDir
     '機能	:フォルダ内のファイルを削除
-    Public Shared Sub DleteFile_forDir(ByVal dir As String)
+    Public Shared Sub DeleteFile_forDir(ByVal dir As String)
         For Each f As String In Directory.GetFiles(dir)
             File.Delete(f)
         Next
@@ -23,9 +23,9 @@ Public Class ComUtil
         player.Play()
     End Sub
 
-    '関数名	:ConvGMT_ToDtaetime
+    '関数名	:ConvGMT_ToDatetime
     '機能	:"Wed Aug 27 13:08:45 +0000 2008" 形式の日時を現地時刻にする
-    Public Shared Function ConvGMT_ToDtaetime(ByVal s As String) As DateTime
+    Public Shared Function ConvGMT_ToDatetime(ByVal s As String) As DateTime
         Return DateTimeOffset.ParseExact(s, "ddd MMM dd HH:mm:ss zzz yyyy", CultureInfo.InvariantCulture).LocalDateTime
     End Function
 

@@ -9,7 +9,7 @@ Public Class ConFunc
     ''' Lock target for WriteLog_FW, so all log writes in the process run one at a time and lines
     ''' never interleave.
     ''' </summary>
-    Private Shared dummy As String = ""
+    Private Shared logLock As String = ""
 
     ''---------------------------
     '''<summary>
@@ -50,7 +50,7 @@ Public Class ConFunc
     '機能	:ログ出力
     Public Shared Sub WriteLog_FW(ByVal fp As String, ByVal str As String)
         Dim sw As StreamWriter = Nothing
-        SyncLock dummy
+        SyncLock logLock
             Try
                 ' fp is a format string that receives the current time as {0}, e.g.
                 ' "log{0:yyyyMMdd}.txt" gives one file per day.
