@@ -89,9 +89,8 @@ Public Class Form3
 
             Me.DataGridView1.DataSource = Me.DT_Twit
             DataGridView1.Columns(GridColumns.image.ToString).Width = NUM_ColWidth_image
-            ' Index 2 is the text column, per the order above. For example, a grid 768 wide gives
-            ' 768 - (60 + 30) = 678.
-            DataGridView1.Columns(2).Width = DataGridView1.Width - (NUM_ColWidth_image + 30)
+            ' For example, a grid 768 wide gives a text column 768 - (60 + 30) = 678 wide.
+            DataGridView1.Columns(GridColumns.text.ToString).Width = DataGridView1.Width - (NUM_ColWidth_image + 30)
             DataGridView1.Columns(GridColumns.text.ToString).DefaultCellStyle.WrapMode = DataGridViewTriState.True
             DataGridView1.Columns(GridColumns.text.ToString).DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
 
@@ -457,7 +456,6 @@ Public Class Form3
             Next
 
             ' The grid still shows the previous table until Disp_GridView rebinds to this one.
-            DT_Twit = New DataTable
             DT_Twit = retDt.Copy
             Exit Sub
 
@@ -468,7 +466,6 @@ Public Class Form3
     End Sub
     Public Sub DownloadImage(ByVal url As String, ByVal uid As String)
         Try
-            Dim STR_expTxt As String = STR_SAVE_PATH_IMG
             Dim SavePath As String
             Dim DateCre As DateTime
             Dim DateNow As DateTime
@@ -477,7 +474,7 @@ Public Class Form3
 
             ' The image file name is the user id. A newer image for the same user replaces the
             ' same file.
-            SavePath = IO.Path.Combine(STR_expTxt, uid)
+            SavePath = IO.Path.Combine(STR_SAVE_PATH_IMG, uid)
             DateCre = System.IO.File.GetCreationTime(SavePath)
 
             If System.IO.File.Exists(SavePath) Then
@@ -657,12 +654,12 @@ Public Class Form3
             End If
 
             '### 2009/07/16 ADD_START
-            Dim mcounter As Integer = System.GC.GetTotalMemory((False))
+            Dim mcounter As Integer = System.GC.GetTotalMemory(False)
             WriteLog02(AppUtilities.GetConfig("Log"), "DispProc():Add_ct=" & NUM_Count_Add & ",All_CT= " & DT_Twit.Rows.Count & ",TotalMemory=" & mcounter.ToString("N"))
 
             System.GC.Collect()
 
-            Dim mcounter2 As Integer = System.GC.GetTotalMemory((False))
+            Dim mcounter2 As Integer = System.GC.GetTotalMemory(False)
             WriteLog02(AppUtilities.GetConfig("Log"), "Timer1_Tick(),All_CT= " & DT_Twit.Rows.Count & ",TotalMemory=" & mcounter2.ToString("N"))
 
             Timer1.Enabled = True

@@ -40,8 +40,6 @@ Public Class frm_Main
             ' Settings are reread from the file on every call.
             DT_Config = Form3.ReadXML_AppConf()
 
-            Dim NW_Cred As New System.Net.NetworkCredential(DT_Config.user_name, _
-                                            DT_Config.user_pass)
             STR_HTTP_Res = HttpUtil.OAuth_ReadTweet()
 
         Catch ex As System.Exception

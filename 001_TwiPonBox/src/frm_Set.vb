@@ -108,7 +108,6 @@ Public Class frm_Set
         Dim s_fnm() As String
         Dim sFn As String
         Dim sFn_chk As Object
-        Dim sFn_x As String
         Dim ds_to As String
         Dim ds_lo As String
         Dim ds_no As String
@@ -122,7 +121,6 @@ Public Class frm_Set
             For Each sFn In s_fnm       'ファイル一覧を検索
                 sFn_chk = System.IO.Path.GetExtension(sFn)      '拡張部のみ取得
                 If LCase(sFn_chk) = ".wav" Then
-                    sFn_x = sFn             '保存
                     sFn = System.IO.Path.GetFileName(sFn)
                     ComboBox1.Items.Add(sFn)
                 End If
